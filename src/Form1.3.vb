@@ -80,7 +80,7 @@ Partial Public Class Form1
         lineeTB = TextBox2.Lines.Count
     End Sub ' pulsante delete selezionate =============================================
 
-    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         Dim nrigs As Integer = DataGridView1.RowCount, ndeleted As Integer = 0,
         OADate As Double, dateC As Date, oggi As Date = Date.Now
 
@@ -346,7 +346,7 @@ Partial Public Class Form1
 
     End Sub ' cancella tutte le cartelle vuote del disco selezionato ================
 
-    Private Sub AggiornamentiToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub AggiornamentiToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AggiornamentiToolStripMenuItem.Click
         Dim webCli As New System.Net.WebClient
         Dim vers_NEW As String
         webCli.DownloadFile("http://updates.example/app/VersDEF.txt", "C:\Temp\VersDEF.txt")
@@ -389,7 +389,7 @@ Partial Public Class Form1
         End If
     End Sub ' possibilita di selezionare un solo driver
 
-    Private Sub Reset_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Reset_Click(sender As System.Object, e As System.EventArgs) Handles Reset.Click
         DataGridView1.Rows.Clear()
         DataGridView1.Visible = False
         RadioButton3.Checked = True
@@ -418,7 +418,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub GuidaToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub GuidaToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles GuidaToolStripMenuItem.Click
         Guide.ShowDialog()
     End Sub '============ GUIDE ==============
 
@@ -427,7 +427,7 @@ Partial Public Class Form1
         Process.Start("explorer.exe", ControlChars.Quote & dirself & ControlChars.Quote)
     End Sub 'apri la directory con doppio click su nome della cartella
 
-    Private Sub SalvaListaToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) ' SAlva la lista delle cartelle in Excel ( visibile e nascosto)
+    Private Sub SalvaListaToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SalvaListaToolStripMenuItem.Click ' SAlva la lista delle cartelle in Excel ( visibile e nascosto)
 
         Cursor = Cursors.WaitCursor
 

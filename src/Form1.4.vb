@@ -4,7 +4,7 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub ListaCartelleEliminate_Click(sender As Object, e As EventArgs)
+    Private Sub ListaCartelleEliminate_Click(sender As Object, e As EventArgs) Handles ListaCartelleEliminate.Click
         Dim i As Integer
         Dim j As Integer
         Me.Cursor = Cursors.WaitCursor
@@ -31,7 +31,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub RestoreCartelleEliminateToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub RestoreCartelleEliminateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RestoreCartelleEliminateToolStripMenuItem.Click
         Dim i As Integer
         Dim j As Integer
         Dim lineeTB2 As String
@@ -121,7 +121,7 @@ Partial Public Class Form1
         Me.Cursor = Cursors.Arrow
     End Sub
 
-    Private Sub ItalianoToolStripMenuItem1_Click(sender As Object, e As EventArgs)
+    Private Sub ItalianoToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ItalianoToolStripMenuItem1.Click
         cc = "it"
         ' write lingua.dat
         Using outputFile As System.IO.TextWriter = System.IO.File.CreateText(DirPathDat & "Lingua.dat")
@@ -130,7 +130,7 @@ Partial Public Class Form1
         Application.Restart()
     End Sub
 
-    Private Sub IngleseToolStripMenuItem1_Click(sender As Object, e As EventArgs)
+    Private Sub IngleseToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles IngleseToolStripMenuItem1.Click
         cc = "en"
         ' write lingua.dat
         Using outputFile As System.IO.TextWriter = System.IO.File.CreateText(DirPathDat & "Lingua.dat")
@@ -139,18 +139,18 @@ Partial Public Class Form1
         Application.Restart()
     End Sub
 
-    Private Sub InfoToolStripMenuItem1_Click(sender As Object, e As EventArgs)
+    Private Sub InfoToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles InfoToolStripMenuItem1.Click
         Info.Show()
     End Sub
 
     ''' <summary>
     ''' End stops the application at once, without raising the form's closing events.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs)
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         End
     End Sub
 
-    Private Sub CreaPuntoRipristinoToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CreaPuntoRipristinoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CreaPuntoRipristinoToolStripMenuItem.Click
         Me.Cursor = Cursors.WaitCursor
         Dim Service As Object = GetObject("winmgmts:\\.\root\default:Systemrestore")
         If Not Service Is Nothing Then
@@ -177,7 +177,7 @@ Partial Public Class Form1
         Me.Cursor = Cursors.Arrow
     End Sub
 
-    Private Sub NumeroMesiToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub NumeroMesiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NumeroMesiToolStripMenuItem.Click
         Select Case cc
             Case "it"
                 ' The prompt shows the current nrMesi as its default value.
@@ -189,7 +189,7 @@ Partial Public Class Form1
         End Select
     End Sub
 
-    Private Sub MiglioramentiToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub MiglioramentiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MiglioramentiToolStripMenuItem.Click
         Miglioramenti.ShowDialog()
     End Sub
 
