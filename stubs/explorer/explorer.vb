@@ -1,0 +1,21 @@
+' STAND-IN for Windows Explorer, which is not on these machines. The start command puts its folder
+' on the PATH, so Process.Start("explorer.exe", folder) opens this window: the folder's path as its
+' title and its contents in a list.
+Imports System.IO
+Imports System.Windows.Forms
+
+Module Explorer
+    Sub Main(args As String())
+        Dim cartella = String.Join(" ", args)
+        Dim lista As New ListBox With {.Dock = DockStyle.Fill}
+        If Directory.Exists(cartella) Then
+            lista.Items.AddRange(Directory.GetFileSystemEntries(cartella).Select(AddressOf Path.GetFileName).ToArray())
+            If lista.Items.Count = 0 Then lista.Items.Add("(empty folder)")
+        Else
+            lista.Items.Add("(no such folder)")
+        End If
+        Dim finestra As New Form With {.Text = cartella, .Width = 500, .Height = 350}
+        finestra.Controls.Add(lista)
+        Application.Run(finestra)
+    End Sub
+End Module
