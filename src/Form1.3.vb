@@ -112,7 +112,7 @@ Partial Public Class Form1
                         Dim OADATE1 As Double
                         OADATE1 = dateC.ToOADate
                         dateC = DataGridView1.Rows(nrigs).Cells(4).Value
-                        If dateC.ToOADate = OADATE1 AndAlso (OADate - OADATE1 > 180) Then ' data antecedente a 180 giorni
+                        If dateC.ToOADate = OADATE1 AndAlso (OADate - OADATE1 > nrMesi * 30) Then ' data antecedente a nrMesi mesi
 
                             Try
                                 My.Computer.FileSystem.DeleteDirectory(DataGridView1.Rows(nrigs).Cells(2).Value. _
@@ -147,7 +147,7 @@ Partial Public Class Form1
                         Dim OADATE1 As Double
                         OADATE1 = dateC.ToOADate
                         dateC = DataGridView1.Rows(nrigs).Cells(4).Value
-                        If dateC.ToOADate = OADATE1 AndAlso (OADate - OADATE1 > 180) Then ' data antecedente a 180 giorni
+                        If dateC.ToOADate = OADATE1 AndAlso (OADate - OADATE1 > nrMesi * 30) Then ' data antecedente a nrMesi mesi
 
                             Try
                                 My.Computer.FileSystem.DeleteDirectory(DataGridView1.Rows(nrigs).Cells(2).Value. _
@@ -442,9 +442,10 @@ Partial Public Class Form1
         ws.Range("D1").Value = " Data Creazione"
         ws.Range("E1").Value = " Ultimo accesso "
 
+        nDirTot = DataGridView1.Rows.Count - 1
         For r = 1 To nDirTot
             For x = 0 To 4
-                ws.Cells(r + 1, x + 1) = DataGridView1.Rows(r).Cells(x).Value
+                ws.Cells(r + 1, x + 1) = DataGridView1.Rows(r - 1).Cells(x).Value
             Next
         Next
         excel.DisplayAlerts = False ' serve per non chiedere la conferma
