@@ -568,7 +568,7 @@ Partial Public Class Form1
             ' from total + 1.
             total = arr(0)
             Label3.Text = String.Format("{0:N0}", total)
-            For row = 1 To arr(0) - 1
+            For row = 0 To arr(0) - 1
                 DataGridView1.Rows(row).Cells(0).Style.BackColor = Color.GreenYellow
             Next
 
@@ -807,7 +807,7 @@ Partial Public Class Form1
                             End Try
                         End If
                     Next
-                    For row = total To total + (arr(k) - 1) - 1
+                    For row = total To total + arr(k) - 1
                         DataGridView1.Rows(row).Cells(0).Style.BackColor = Color.Yellow
                     Next
                     ' total grows after each root so the next root's numbers continue. Example:
@@ -1446,7 +1446,7 @@ Partial Public Class Form1
             ' total is kept equal to the green count, like in the all-areas mode. No later group
             ' follows in this branch.
             total = arr(0)
-            For row = 1 To arr(0) - 1
+            For row = 0 To arr(0) - 1
                 DataGridView1.Rows(row).Cells(0).Style.BackColor = Color.GreenYellow
             Next
             Cursor = Cursors.Arrow
@@ -1830,7 +1830,7 @@ Partial Public Class Form1
                     total = total + arr(r)
                     ' Label3 shows the running number of empty folders after each root.
                     Label3.Text = String.Format("{0:N0}", total)
-                    For row = 1 To total - 1
+                    For row = 0 To total - 1
                         DataGridView1.Rows(row).Cells(0).Style.BackColor = Color.Yellow
                     Next
                 Next
@@ -2210,7 +2210,7 @@ Partial Public Class Form1
             ' Only arr(1) is used in this mode, so total ends equal to the number of rows this
             ' scan added.
             total = total + arr(k)
-            For row = 1 To total - 1
+            For row = 0 To total - 1
                 DataGridView1.Rows(row).Cells(0).Style.BackColor = Color.Red
             Next
             ' Label3 is set only once, after colouring, because no other group follows in this
