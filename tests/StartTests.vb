@@ -1,0 +1,15 @@
+Public Class StartTests
+    <Fact>
+    Public Sub StartReadsLanguageListsDrivesAndChecksForUpdates()
+        Ui.Run(
+            Sub(ui)
+                Dim form = ui.Start()
+                Assert.Equal(File.ReadAllLines(DirPathDat & "Lingua.dat")(0), cc)
+                Assert.Equal("Cerca cartelle vuote", form.Button4.Text)
+                Assert.Contains("/", form.CheckedListBox1.Items.Cast(Of String))
+                Assert.True(form.CheckedListBox1.GetItemChecked(0))
+                Assert.Equal(VersInst, File.ReadAllLines("C:/Temp/VersDEF.txt")(0))
+                Assert.Empty(ui.Seen)
+            End Sub)
+    End Sub
+End Class
