@@ -128,7 +128,7 @@ Partial Public Class Form1
                         End If
                     Loop
                     Dim md As Integer = DataGridView1.Rows.Count
-                    Label3.Text = String.Format("{0: N0}", md - 1)
+                    Label3.Text = String.Format("{0:N0}", md - 1)
 
                     Label7.Text = String.Format("{0:N0}", ndeleted)
                     If ndeleted = 0 Then : MessageBox.Show("Nessuna cartella da eliminare", "ELIMINAZIONE CARTELLE", _
