@@ -6,7 +6,7 @@
 # the profile. Needs a display (under Xvfb: DISPLAY=:99 bash start.sh).
 set -euo pipefail
 cd "$(dirname "$0")"
-for p in src stubs/UpdateServer stubs/DEFup stubs/explorer; do dotnet build "$p" -nologo -v q -clp:ErrorsOnly\;NoSummary; done
+for p in src stubs/UpdateServer stubs/DEFup stubs/explorer; do dotnet build "$p" -nologo -v q "-clp:ErrorsOnly;NoSummary"; done
 mkdir -p run/updates "run/C:/Temp" "run/C:/Windows" "$HOME/Documents" "$HOME/Downloads"
 cp stubs/updates/VersDEF.txt stubs/DEFup/bin/Debug/net48/DEFup.exe run/updates/
 mono stubs/UpdateServer/bin/Debug/net48/UpdateServer.exe run/updates 8931 &

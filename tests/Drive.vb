@@ -21,10 +21,13 @@ Public Class Drive
         Next
     End Sub
 
-    ' Sets a folder's last access and last write (and so its creation time here) days ago.
+    ' Sets a folder's last access and last write (and so its creation time here) days ago. Here,
+    ' unlike on Windows, reading a folder updates its last access: chattr +A keeps it as set.
     Public Sub Age(folder As String, accessDays As Integer, writeDays As Integer)
-        Directory.SetLastWriteTime(Root & folder, Date.Now.AddDays(-writeDays))
-        Directory.SetLastAccessTime(Root & folder, Date.Now.AddDays(-accessDays))
+        Dim today = Date.Now
+        Directory.SetLastWriteTime(Root & folder, today.AddDays(-writeDays))
+        Directory.SetLastAccessTime(Root & folder, today.AddDays(-accessDays))
+        Process.Start("chattr", "+A """ & Root & folder & """").WaitForExit()
     End Sub
 
     ' Checks this drive as the only one, as the user does.
