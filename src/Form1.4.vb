@@ -79,6 +79,8 @@ Partial Public Class Form1
                 pr.Kill()
             Next
             My.Computer.FileSystem.DeleteFile(DirPath & "\Documents\CartEliminate.xlsx")
+            ' The list was restored: this session has still removed nothing.
+            lineeTB = 0
             Me.Cursor = Cursors.Arrow
             Exit Sub
 
