@@ -12,4 +12,21 @@ Public Class StartTests
                 Assert.Empty(ui.Seen)
             End Sub)
     End Sub
+
+    <Fact>
+    Public Sub StartOffersANewerVersionAndStartsItsInstaller()
+        Dim served = Path.Combine(Ui.Work, "updates", "VersDEF.txt")
+        File.WriteAllText(served, "9.9" & vbLf)
+        Try
+            Ui.Run(
+                Sub(ui)
+                    ui.Answers.Enqueue(DialogResult.Yes)
+                    ui.Start()
+                    Assert.Single(ui.SeenWith("Versione attuale  " & VersInst & "   Nuova versione: 9.9"))
+                End Sub)
+        Finally
+            File.WriteAllText(served, VersInst & vbLf)
+        End Try
+        MenuTests.InstallerRan()
+    End Sub
 End Class
