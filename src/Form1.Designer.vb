@@ -239,15 +239,15 @@ Partial Public Class Form1
         resources.ApplyResources(Me.GroupBox2, "GroupBox2")
         Me.Button2.Location = New System.Drawing.Point(8, 20)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(138, 30)
+        Me.Button2.Size = New System.Drawing.Size(124, 30)
         resources.ApplyResources(Me.Button2, "Button2")
-        Me.NumericUpDown1.Location = New System.Drawing.Point(152, 25)
+        Me.NumericUpDown1.Location = New System.Drawing.Point(138, 25)
         Me.NumericUpDown1.Maximum = New Decimal(New Integer() {240, 0, 0, 0})
         Me.NumericUpDown1.Name = "NumericUpDown1"
         Me.NumericUpDown1.Size = New System.Drawing.Size(44, 22)
         Me.NumericUpDown1.Value = New Decimal(New Integer() {12, 0, 0, 0})
         Me.Label9.AutoSize = True
-        Me.Label9.Location = New System.Drawing.Point(198, 28)
+        Me.Label9.Location = New System.Drawing.Point(184, 28)
         Me.Label9.Name = "Label9"
         resources.ApplyResources(Me.Label9, "Label9")
         Me.Button3.Location = New System.Drawing.Point(8, 56)

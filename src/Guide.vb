@@ -7,7 +7,7 @@ Public Class Guide
                 Text = "Guide"
                 Testo.Text = String.Join(vbCrLf, {
                     "1. Check one drive in the list (only one at a time).",
-                    "2. Choose what to search: All (general folders in green, program folders in yellow, Windows folders in red), General, Program folders or Windows folders.",
+                    "2. Choose what to search: All areas (general folders in green, program folders in yellow, Windows folders in red), General, Program folders or Windows folders.",
                     "3. Press 'Search empty folders'. The list shows number, name, path, last access and creation date; click a title to sort, double-click a row to open the folder.",
                     "",
                     "Delete selected: removes the rows you selected.",
@@ -24,7 +24,7 @@ Public Class Guide
                 Text = "Guida"
                 Testo.Text = String.Join(vbCrLf, {
                     "1. Seleziona un driver nella lista (uno solo alla volta).",
-                    "2. Scegli cosa cercare: Tutte (cartelle generali in verde, dei programmi in giallo, di Windows in rosso), Generali, Cartelle dei programmi o Cartelle di Windows.",
+                    "2. Scegli cosa cercare: Tutte le aree (cartelle generali in verde, dei programmi in giallo, di Windows in rosso), Generali, Cartelle dei programmi o Cartelle di Windows.",
                     "3. Premi 'Cerca cartelle vuote'. La lista mostra numero, nome, percorso, ultimo accesso e data di creazione; clic sui titoli per ordinare, doppio clic su una riga per aprire la cartella.",
                     "",
                     "Elimina selezionate: rimuove le righe selezionate.",
