@@ -13,7 +13,7 @@ mono stubs/UpdateServer/bin/Debug/net48/UpdateServer.exe run/updates 8931 &
 server=$!
 trap 'kill $server' EXIT
 cd run
-http_proxy=http://127.0.0.1:8931 MONO_IOMAP=all PATH="$PWD/../stubs/explorer/bin/Debug/net48:$PATH" \
+http_proxy=http://127.0.0.1:8931 MONO_IOMAP=all PATH="$PWD/../stubs/explorer:$PATH" \
   mono ../src/bin/Debug/net48/WindowsApplication4.exe
 # A language switch restarts the program as a new process: the server stays while one runs.
 while pgrep -f WindowsApplication4.exe > /dev/null; do sleep 1; done

@@ -1,6 +1,6 @@
 ' STAND-IN for Windows Explorer, which is not on these machines. The start command puts its folder
-' on the PATH, so Process.Start("explorer.exe", folder) opens this window: the folder's path as its
-' title and its contents in a list.
+' on the PATH, so Process.Start("explorer.exe", folder) opens this window (through the script
+' explorer.exe beside this file): the folder's path as its title and above its contents.
 Imports System.IO
 Imports System.Windows.Forms
 
@@ -16,6 +16,7 @@ Module Explorer
         End If
         Dim finestra As New Form With {.Text = cartella, .Width = 500, .Height = 350}
         finestra.Controls.Add(lista)
+        finestra.Controls.Add(New Label With {.Text = cartella, .Dock = DockStyle.Top})
         Application.Run(finestra)
     End Sub
 End Module
