@@ -81,7 +81,7 @@ Partial Public Class Form1
         Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CreaListaToolStripMenuItem, Me.Guida, Me.LinguaToolStripMenuItem1, Me.InfoToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
-        Me.MenuStrip1.Size = New System.Drawing.Size(960, 24)
+        Me.MenuStrip1.Size = New System.Drawing.Size(980, 24)
         '
         'CreaListaToolStripMenuItem
         '
@@ -140,7 +140,7 @@ Partial Public Class Form1
         Me.Panel1.Controls.Add(Me.Button4)
         Me.Panel1.Location = New System.Drawing.Point(12, 34)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(250, 300)
+        Me.Panel1.Size = New System.Drawing.Size(270, 300)
         Me.Label2.AutoSize = True
         Me.Label2.Location = New System.Drawing.Point(8, 8)
         Me.Label2.Name = "Label2"
@@ -148,14 +148,14 @@ Partial Public Class Form1
         Me.CheckedListBox1.CheckOnClick = True
         Me.CheckedListBox1.Location = New System.Drawing.Point(8, 30)
         Me.CheckedListBox1.Name = "CheckedListBox1"
-        Me.CheckedListBox1.Size = New System.Drawing.Size(232, 94)
+        Me.CheckedListBox1.Size = New System.Drawing.Size(252, 94)
         Me.GroupBox1.Controls.Add(Me.RadioButton6)
         Me.GroupBox1.Controls.Add(Me.RadioButton3)
         Me.GroupBox1.Controls.Add(Me.RadioButton4)
         Me.GroupBox1.Controls.Add(Me.RadioButton5)
         Me.GroupBox1.Location = New System.Drawing.Point(8, 130)
         Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Size = New System.Drawing.Size(232, 122)
+        Me.GroupBox1.Size = New System.Drawing.Size(252, 122)
         resources.ApplyResources(Me.GroupBox1, "GroupBox1")
         Me.RadioButton6.AutoSize = True
         Me.RadioButton6.Location = New System.Drawing.Point(10, 20)
@@ -175,7 +175,7 @@ Partial Public Class Form1
         resources.ApplyResources(Me.RadioButton5, "RadioButton5")
         Me.Button4.Location = New System.Drawing.Point(8, 258)
         Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(232, 32)
+        Me.Button4.Size = New System.Drawing.Size(252, 32)
         resources.ApplyResources(Me.Button4, "Button4")
         '
         'Panel2: folders analysed, empty and removed
@@ -189,12 +189,12 @@ Partial Public Class Form1
         Me.Panel2.Controls.Add(Me.Label7)
         Me.Panel2.Location = New System.Drawing.Point(12, 340)
         Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(250, 90)
+        Me.Panel2.Size = New System.Drawing.Size(270, 90)
         Me.Label4.AutoSize = True
         Me.Label4.Location = New System.Drawing.Point(8, 8)
         Me.Label4.Name = "Label4"
         resources.ApplyResources(Me.Label4, "Label4")
-        Me.Label1.Location = New System.Drawing.Point(160, 8)
+        Me.Label1.Location = New System.Drawing.Point(180, 8)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(80, 18)
         Me.Label1.TextAlign = System.Drawing.ContentAlignment.TopRight
@@ -202,7 +202,7 @@ Partial Public Class Form1
         Me.Label5.Location = New System.Drawing.Point(8, 34)
         Me.Label5.Name = "Label5"
         resources.ApplyResources(Me.Label5, "Label5")
-        Me.Label3.Location = New System.Drawing.Point(160, 34)
+        Me.Label3.Location = New System.Drawing.Point(180, 34)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(80, 18)
         Me.Label3.TextAlign = System.Drawing.ContentAlignment.TopRight
@@ -210,7 +210,7 @@ Partial Public Class Form1
         Me.Label6.Location = New System.Drawing.Point(8, 60)
         Me.Label6.Name = "Label6"
         resources.ApplyResources(Me.Label6, "Label6")
-        Me.Label7.Location = New System.Drawing.Point(160, 60)
+        Me.Label7.Location = New System.Drawing.Point(180, 60)
         Me.Label7.Name = "Label7"
         Me.Label7.Size = New System.Drawing.Size(80, 18)
         Me.Label7.TextAlign = System.Drawing.ContentAlignment.TopRight
@@ -224,10 +224,10 @@ Partial Public Class Form1
         Me.Panel4.Controls.Add(Me.Button1)
         Me.Panel4.Location = New System.Drawing.Point(12, 436)
         Me.Panel4.Name = "Panel4"
-        Me.Panel4.Size = New System.Drawing.Size(250, 192)
+        Me.Panel4.Size = New System.Drawing.Size(270, 192)
         Me.Button5.Location = New System.Drawing.Point(8, 8)
         Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(232, 30)
+        Me.Button5.Size = New System.Drawing.Size(252, 30)
         resources.ApplyResources(Me.Button5, "Button5")
         Me.GroupBox2.Controls.Add(Me.Button2)
         Me.GroupBox2.Controls.Add(Me.NumericUpDown1)
@@ -235,32 +235,32 @@ Partial Public Class Form1
         Me.GroupBox2.Controls.Add(Me.Button3)
         Me.GroupBox2.Location = New System.Drawing.Point(8, 44)
         Me.GroupBox2.Name = "GroupBox2"
-        Me.GroupBox2.Size = New System.Drawing.Size(232, 96)
+        Me.GroupBox2.Size = New System.Drawing.Size(252, 96)
         resources.ApplyResources(Me.GroupBox2, "GroupBox2")
         Me.Button2.Location = New System.Drawing.Point(8, 20)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(124, 30)
+        Me.Button2.Size = New System.Drawing.Size(140, 30)
         resources.ApplyResources(Me.Button2, "Button2")
-        Me.NumericUpDown1.Location = New System.Drawing.Point(138, 25)
+        Me.NumericUpDown1.Location = New System.Drawing.Point(154, 25)
         Me.NumericUpDown1.Maximum = New Decimal(New Integer() {240, 0, 0, 0})
         Me.NumericUpDown1.Name = "NumericUpDown1"
         Me.NumericUpDown1.Size = New System.Drawing.Size(44, 22)
         Me.NumericUpDown1.Value = New Decimal(New Integer() {12, 0, 0, 0})
         Me.Label9.AutoSize = True
-        Me.Label9.Location = New System.Drawing.Point(184, 28)
+        Me.Label9.Location = New System.Drawing.Point(200, 28)
         Me.Label9.Name = "Label9"
         resources.ApplyResources(Me.Label9, "Label9")
         Me.Button3.Location = New System.Drawing.Point(8, 56)
         Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(216, 30)
+        Me.Button3.Size = New System.Drawing.Size(236, 30)
         resources.ApplyResources(Me.Button3, "Button3")
         Me.Button6.Location = New System.Drawing.Point(8, 148)
         Me.Button6.Name = "Button6"
-        Me.Button6.Size = New System.Drawing.Size(114, 32)
+        Me.Button6.Size = New System.Drawing.Size(124, 32)
         resources.ApplyResources(Me.Button6, "Button6")
-        Me.Button1.Location = New System.Drawing.Point(126, 148)
+        Me.Button1.Location = New System.Drawing.Point(136, 148)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(114, 32)
+        Me.Button1.Size = New System.Drawing.Size(124, 32)
         resources.ApplyResources(Me.Button1, "Button1")
         '
         'Panel3: status shown while no list is on screen
@@ -269,7 +269,7 @@ Partial Public Class Form1
         Me.Panel3.Controls.Add(Me.PictureBox1)
         Me.Panel3.Controls.Add(Me.PictureBox2)
         Me.Panel3.Controls.Add(Me.TextBox1)
-        Me.Panel3.Location = New System.Drawing.Point(272, 34)
+        Me.Panel3.Location = New System.Drawing.Point(292, 34)
         Me.Panel3.Name = "Panel3"
         Me.Panel3.Size = New System.Drawing.Size(676, 440)
         Me.PictureBox1.Location = New System.Drawing.Point(10, 10)
@@ -291,7 +291,7 @@ Partial Public Class Form1
         'DataGridView1: the empty folders found
         '
         Me.DataGridView1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column1, Me.Column2, Me.Column3, Me.Column5, Me.Column4})
-        Me.DataGridView1.Location = New System.Drawing.Point(272, 34)
+        Me.DataGridView1.Location = New System.Drawing.Point(292, 34)
         Me.DataGridView1.Name = "DataGridView1"
         Me.DataGridView1.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect
         Me.DataGridView1.Size = New System.Drawing.Size(676, 440)
@@ -313,10 +313,10 @@ Partial Public Class Form1
         '
         'ProgressBar1, TextBox2 (removed folders)
         '
-        Me.ProgressBar1.Location = New System.Drawing.Point(272, 480)
+        Me.ProgressBar1.Location = New System.Drawing.Point(292, 480)
         Me.ProgressBar1.Name = "ProgressBar1"
         Me.ProgressBar1.Size = New System.Drawing.Size(676, 20)
-        Me.TextBox2.Location = New System.Drawing.Point(272, 506)
+        Me.TextBox2.Location = New System.Drawing.Point(292, 506)
         Me.TextBox2.Multiline = True
         Me.TextBox2.Name = "TextBox2"
         Me.TextBox2.ReadOnly = True
@@ -326,7 +326,7 @@ Partial Public Class Form1
         'Form1
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
-        Me.ClientSize = New System.Drawing.Size(960, 640)
+        Me.ClientSize = New System.Drawing.Size(980, 640)
         Me.Controls.Add(Me.DataGridView1)
         Me.Controls.Add(Me.Panel3)
         Me.Controls.Add(Me.ProgressBar1)
