@@ -56,13 +56,19 @@ Public Class MenuTests
     End Sub
 
     <Fact>
-    Public Sub GuideAndImprovementsOpenAsDialogs()
+    Public Sub GuideTellsHowToUseTheWindow()
         Ui.Run(
             Sub(ui)
-                Dim form = ui.Start()
-                form.GuidaToolStripMenuItem.PerformClick()
+                ui.Start().GuidaToolStripMenuItem.PerformClick()
                 Assert.Single(ui.SeenWith("Cerca cartelle vuote"))
-                form.MiglioramentiToolStripMenuItem.PerformClick()
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ImprovementsShowWhatThisVersionOffers()
+        Ui.Run(
+            Sub(ui)
+                ui.Start().MiglioramentiToolStripMenuItem.PerformClick()
                 Assert.Single(ui.SeenWith("Versione " & VersInst))
             End Sub)
     End Sub
