@@ -156,10 +156,7 @@ Public Class DeleteTests
                     Dim doubleClick = GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                     doubleClick.Invoke(s.Form.DataGridView1, {New MouseEventArgs(MouseButtons.Left, 2, 10, 40, 0)})
                     Dim opened = Path.Combine(bin, "opened")
-                    Dim waited = Stopwatch.StartNew()
-                    Do Until File.Exists(opened) OrElse waited.Elapsed.TotalSeconds > 20
-                        Threading.Thread.Sleep(100)
-                    Loop
+                    Ui.WaitFor(Function() File.Exists(opened), 20)
                     Assert.Equal(CStr(row.Cells(2).Value), File.ReadAllText(opened))
                 End Sub)
         Finally

@@ -8,11 +8,7 @@ Public Class MenuTests
         Process.Start(New ProcessStartInfo("mono", """" & GetType(Child).Assembly.Location & """ " & click & " """ & lines & """") With {
             .UseShellExecute = False, .WorkingDirectory = Path.Combine(Ui.Work, "run")})
         Dim running = Function() Directory.GetDirectories("/proc").Any(Function(p) CommandLine(p).Contains(lines))
-        Dim waited = Stopwatch.StartNew()
-        Do Until waited.Elapsed.TotalSeconds > 60 OrElse
-            (File.Exists(lines) AndAlso File.ReadAllLines(lines).Length >= expected AndAlso Not running())
-            Threading.Thread.Sleep(200)
-        Loop
+        Ui.WaitFor(Function() File.Exists(lines) AndAlso File.ReadAllLines(lines).Length >= expected AndAlso Not running(), 60)
         Assert.False(running(), "the program is still running")
         Return File.ReadAllLines(lines)
     End Function
@@ -101,10 +97,7 @@ Public Class MenuTests
     ' The installer stand-in reports in DEFup.log in the profile that it ran.
     Friend Shared Sub InstallerRan()
         Dim log = Path.Combine(Home, "DEFup.log")
-        Dim waited = Stopwatch.StartNew()
-        Do Until File.Exists(log) OrElse waited.Elapsed.TotalSeconds > 30
-            Threading.Thread.Sleep(100)
-        Loop
+        Ui.WaitFor(Function() File.Exists(log), 30)
         Assert.Contains("DEFup stand-in installer ran", File.ReadAllText(log))
         File.Delete(log)
         File.Delete(Path.Combine(Home, "Downloads", "DEFup.exe"))

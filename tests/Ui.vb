@@ -52,6 +52,14 @@ Public Class Ui
         Return form
     End Function
 
+    ' Waits until the condition holds, or the seconds have passed, for what another process does.
+    Public Shared Sub WaitFor(condition As Func(Of Boolean), seconds As Integer)
+        Dim waited = Stopwatch.StartNew()
+        Do Until condition() OrElse waited.Elapsed.TotalSeconds > seconds
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
     ' The dialogs seen so far whose title or text holds the given words.
     Public Function SeenWith(words As String) As List(Of String)
         Return Seen.Where(Function(s) s.Contains(words)).ToList()
