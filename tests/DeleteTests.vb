@@ -152,9 +152,15 @@ Public Class DeleteTests
                 Sub(ui)
                     Dim s = Scanned(ui, {"a", "b"})
                     Dim row = Drive.Rows(s.Form)(1)
-                    s.Form.DataGridView1.CurrentCell = row.Cells(1)
-                    Dim doubleClick = GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                    doubleClick.Invoke(s.Form.DataGridView1, {New MouseEventArgs(MouseButtons.Left, 2, 10, 40, 0)})
+                    ' A click on the name, then the double-click. A cell put into edit by the second
+                    ' press would cover the name with its editing box, which takes the double-click.
+                    Dim grid = s.Form.DataGridView1
+                    Dim name = grid.GetCellDisplayRectangle(1, row.Index, False)
+                    For Each press In {"OnMouseDown", "OnMouseUp", "OnMouseDown", "OnMouseUp", "OnMouseDoubleClick"}
+                        Dim handler = GetType(DataGridView).GetMethod(press, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                        handler.Invoke(grid, {New MouseEventArgs(MouseButtons.Left, 1, name.X + 5, name.Y + 5, 0)})
+                        Assert.False(grid.IsCurrentCellInEditMode)
+                    Next
                     Dim opened = Path.Combine(bin, "opened")
                     Ui.WaitFor(Function() File.Exists(opened), 20)
                     Assert.Equal(CStr(row.Cells(2).Value), File.ReadAllText(opened))
