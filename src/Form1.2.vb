@@ -275,7 +275,7 @@ Partial Public Class Form1
             ' Quarantine subfolders are counted two levels deep. The inner loop has no Try, so an
             ' access error on any first-level quarantine folder ends this whole block through the
             ' single Try around it.
-            Dim SweeperRecycle As New DirectoryInfo("C:\ProgramData\Microsoft\Windows Defender\Quarantine")
+            Dim SweeperRecycle As New DirectoryInfo(x & "ProgramData\Microsoft\Windows Defender\Quarantine")
             Try
                 For Each subDir In SweeperRecycle.GetDirectories
                     If (subDir.Attributes And FileAttributes.ReparsePoint) <> FileAttributes.ReparsePoint Then
@@ -834,21 +834,23 @@ Partial Public Class Form1
             ' after the loop over roots 1 to 5 this pass counts into arr(6). No earlier pass
             ' touched that slot, so it is still zero. Row numbers continue from total, which
             ' already includes every yellow root.
-            Dim SweeperWindows As New DirectoryInfo("C:\Windows")
-            ' This pass has no Try at any level. An access error anywhere below the Windows folder
-            ' leaves Button4_Click as an exception. The red colouring, the final totals and the
-            ' grid layout that follow are then never reached.
+            Dim SweeperWindows As New DirectoryInfo(x & "Windows")
+            ' As in the Windows-only mode, the walk has an outer Try and one for each of its first
+            ' six levels, so an access error below the Windows folder ends only the loop it happens
+            ' in, and the red colouring, the final totals and the grid layout that follow still run.
+            Try
             For Each subDir0 In SweeperWindows.GetDirectories
                 ' WinSxS and CSC are dropped only as direct children of the Windows folder.
                 If (subDir0.Attributes And FileAttributes.ReparsePoint) <> FileAttributes.ReparsePoint AndAlso subDir0.Name <> "WinSxS" AndAlso subDir0.Name <> "CSC" Then
-                    ' This test is not guarded. A top-level Windows folder that cannot be listed
-                    ' throws out of the handler rather than ending only this loop.
+                    ' A top-level Windows folder that cannot be listed ends the whole pass through the
+                    ' outer Try, as in the Windows-only mode.
                     If subDir0.GetFiles.Length = 0 AndAlso subDir0.GetDirectories.Length = 0 Then
                         arr(k) = arr(k) + 1
                         DataGridView1.Rows.Add(total + arr(k), subDir0.Name, subDir0.FullName, subDir0.LastAccessTime, subDir0.CreationTime)
                     End If
                     i = i + 1
                     ProgressBar1.Value = i
+                    Try
                     For Each subDir In subDir0.GetDirectories
                         If (subDir.Attributes And FileAttributes.ReparsePoint) <> FileAttributes.ReparsePoint Then
                             If subDir.GetFiles.Length = 0 AndAlso subDir.GetDirectories.Length = 0 Then
@@ -857,6 +859,7 @@ Partial Public Class Form1
                             End If
                             i = i + 1
                             ProgressBar1.Value = i
+                            Try
                             For Each subDir2 In subDir.GetDirectories
                                 If (subDir2.Attributes And FileAttributes.ReparsePoint) <> FileAttributes.ReparsePoint Then
                                     If subDir2.GetFiles.Length = 0 AndAlso subDir2.GetDirectories.Length = 0 Then
@@ -865,6 +868,7 @@ Partial Public Class Form1
                                     End If
                                     i = i + 1
                                     ProgressBar1.Value = i
+                                    Try
                                     For Each subDir3 In subDir2.GetDirectories
                                         ' The attribute test and RtBackup apply at depth 4 under
                                         ' the Windows folder. A non-indexed folder is skipped with
@@ -877,6 +881,7 @@ Partial Public Class Form1
                                             End If
                                             i = i + 1
                                             ProgressBar1.Value = i
+                                            Try
                                             For Each subDir4 In subDir3.GetDirectories
                                                 If (subDir4.Attributes And FileAttributes.ReparsePoint) <> FileAttributes.ReparsePoint Then
                                                     If subDir4.GetFiles.Length = 0 AndAlso subDir4.GetDirectories.Length = 0 Then
@@ -885,6 +890,7 @@ Partial Public Class Form1
                                                     End If
                                                     i = i + 1
                                                     ProgressBar1.Value = i
+                                                    Try
                                                     For Each subDir5 In subDir4.GetDirectories
                                                         ' Depth 6 under the Windows folder is depth 7 below
                                                         ' the drive, where the counting pass drops Ngc.
@@ -990,16 +996,28 @@ Partial Public Class Form1
                                                             Next
                                                         End If
                                                     Next
+                                                    Catch ex As Exception
+                                                    End Try
                                                 End If
                                             Next
+                                            Catch ex As Exception
+                                            End Try
                                         End If
                                     Next
+                                    Catch ex As Exception
+                                    End Try
                                 End If
                             Next
+                            Catch ex As Exception
+                            End Try
                         End If
                     Next
+                    Catch ex As Exception
+                    End Try
                 End If
             Next
+            Catch ex As Exception
+            End Try
             ' This loop colours exactly the rows the Windows pass added. With total 40 and arr(6)
             ' = 3, it colours rows 40 to 42, numbered 41 to 43. When the pass found nothing, the
             ' range is empty and no row is touched.
@@ -1215,7 +1233,7 @@ Partial Public Class Form1
             ' The green counter starts at zero, so row numbers start at 1.
             arr(0) = 0
 
-            ' This outer Try is the only guard for the first two levels of this search.
+            ' This outer Try is the only guard for the first level of this search.
             Try
                 For Each subDir0 In Sweeper.GetDirectories
                     If subDir0.Name <> "System Volume Information" AndAlso subDir0.Name <> "$Recycle.Bin" AndAlso subDir0.Name <> "$RECYCLE.BIN" _
@@ -1231,11 +1249,11 @@ Partial Public Class Form1
                             End If
                             i = i + 1
                             ProgressBar1.Value = i
-                            ' Unlike the all-areas mode, this level has no Try of its own. If
-                            ' GetFiles or GetDirectories fails for a second-level folder, or its
-                            ' Value assignment overflows, the exception reaches the Try around the
-                            ' top-level loop and the entire search stops. Rows added up to that
-                            ' point stay in the grid.
+                            ' As in the all-areas mode, this level has its own Try. If GetFiles or
+                            ' GetDirectories fails for a second-level folder, or its Value assignment
+                            ' overflows, only the loop over the current top-level folder's children
+                            ' stops, and the search goes on with the next top-level folder.
+                            Try
                             For Each subDir In subDir0.GetDirectories
                                 If (subDir.Attributes And FileAttributes.ReparsePoint) <> FileAttributes.ReparsePoint Then
                                     If subDir.GetFiles.Length = 0 AndAlso subDir.GetDirectories.Length = 0 Then
@@ -1244,9 +1262,8 @@ Partial Public Class Form1
                                     End If
                                     i = i + 1
                                     ProgressBar1.Value = i
-                                    ' From the third level down each level has its own Try, so
-                                    ' errors there cost only the current folder's remaining
-                                    ' children.
+                                    ' Each deeper level has its own Try too, so errors there cost
+                                    ' only the current folder's remaining children.
                                     Try
                                         For Each subDir2 In subDir.GetDirectories
                                             If (subDir2.Attributes And FileAttributes.ReparsePoint) <> FileAttributes.ReparsePoint Then
@@ -1434,6 +1451,8 @@ Partial Public Class Form1
                                     End Try
                                 End If
                             Next
+                            Catch ex As Exception
+                            End Try
                         End If
                     End If
                 Next
@@ -1637,21 +1656,20 @@ Partial Public Class Form1
             ' applies the same three name and flag filters at the same depths, and stops at the
             ' same 15 levels under each root, as the counting pass, so i stays within z unless
             ' folders appear between the passes. If i does pass z, the ArgumentOutOfRangeException
-            ' from Value is caught by the Try around the whole root loop, and every remaining root
-            ' is skipped. z also carries any nrDir left from an earlier scan, which only adds
-            ' spare room.
+            ' from Value is caught by the Try of the current root, and each later root stops the
+            ' same way at its first folder. z also carries any nrDir left from an earlier scan,
+            ' which only adds spare room.
             ProgressBar1.Maximum = z
             ProgressBar1.Visible = True
-            ' This Try wraps all five roots. If a root does not exist, GetDirectories on it throws
-            ' DirectoryNotFoundException and every root after it is skipped as well. The counting
-            ' pass has a Try per root, so there a missing root only contributes nothing.
-            Try
-                For r = 1 To 5
+            ' Each root has its own Try, as in the counting pass: a root that does not exist or
+            ' cannot be read adds no rows, and the search goes on with the next root.
+            For r = 1 To 5
+                Try
                     Dim Sweeper As New DirectoryInfo(subdirs(r))
                     For Each subDir0 In Sweeper.GetDirectories
                         If (subDir0.Attributes And FileAttributes.ReparsePoint) <> FileAttributes.ReparsePoint Then
-                            ' The Try around this test spans all five roots, so an unreadable
-                            ' first-level folder here also skips every later root.
+                            ' The Try around this test spans the whole root, so an unreadable
+                            ' first-level folder here ends the search of this root.
                             If subDir0.GetFiles.Length = 0 AndAlso subDir0.GetDirectories.Length = 0 Then
                                 arr(r) = arr(r) + 1
                                 ' total starts at zero in this mode, so the first root numbers its
@@ -1833,9 +1851,9 @@ Partial Public Class Form1
                     For row = 0 To total - 1
                         DataGridView1.Rows(row).Cells(0).Style.BackColor = Color.Yellow
                     Next
-                Next
-            Catch ex As Exception
-            End Try
+                Catch ex As Exception
+                End Try
+            Next
             Cursor = Cursors.Arrow
             PictureBox1.Visible = False
             TextBox1.Visible = False

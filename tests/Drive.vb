@@ -30,6 +30,13 @@ Public Class Drive
         Process.Start("chattr", "+A """ & Root & folder & """").WaitForExit()
     End Sub
 
+    ' Makes a folder that denies listing, as some folders do for a user (run.sh runs the tests
+    ' without root's right to read any folder).
+    Public Sub Deny(folder As String)
+        Directory.CreateDirectory(Root & folder)
+        Process.Start("chmod", "000 """ & Root & folder & """").WaitForExit()
+    End Sub
+
     ' Checks this drive as the only one, as the user does.
     Public Sub Check(form As Form1)
         form.CheckedListBox1.SetItemChecked(form.CheckedListBox1.Items.Add(Root), True)

@@ -51,24 +51,54 @@ Public Class ScanTests
 
     <Fact>
     Public Sub AllAreasScanListsThreeGroupsInTheirColours()
-        ' The red group of this mode is the Windows folder of drive C:, here C:/Windows in the working folder.
-        Drive.Make(Path.Combine(Ui.Work, "run") & "/", {"C:/Windows/r1", "C:/Windows/WinSxS/z"})
-        Try
-            Ui.Run(
-                Sub(ui)
-                    Dim form = ui.Start()
-                    Dim drive As New Drive(Tree)
-                    drive.Scan(form, form.RadioButton6)
-                    Dim rows = Drive.Rows(form)
-                    Assert.Equal(Enumerable.Range(1, 10), rows.Select(Function(r) CInt(r.Cells(0).Value)))
-                    Assert.Equal("10", form.Label3.Text)
-                    Dim colours = rows.Select(Function(r) r.Cells(0).Style.BackColor).ToList()
-                    Assert.Equal(Enumerable.Repeat(Color.GreenYellow, 3).Concat(Enumerable.Repeat(Color.Yellow, 6)).Concat({Color.Red}), colours)
-                    Assert.EndsWith("C:/Windows/r1", CStr(rows(9).Cells(2).Value))
-                End Sub)
-        Finally
-            Directory.Delete(Path.Combine(Ui.Work, "run", "C:", "Windows"), True)
-        End Try
+        Ui.Run(
+            Sub(ui)
+                Dim form = ui.Start()
+                Dim drive As New Drive(Tree)
+                drive.Scan(form, form.RadioButton6)
+                Dim rows = Drive.Rows(form)
+                Assert.Equal(Enumerable.Range(1, 11), rows.Select(Function(r) CInt(r.Cells(0).Value)))
+                Assert.Equal("11", form.Label3.Text)
+                Dim colours = rows.Select(Function(r) r.Cells(0).Style.BackColor).ToList()
+                Assert.Equal(Enumerable.Repeat(Color.GreenYellow, 3).Concat(Enumerable.Repeat(Color.Yellow, 6)).Concat(Enumerable.Repeat(Color.Red, 2)), colours)
+                ' The red group is the Windows folder of the checked drive.
+                Assert.Equal({"Windows/System32/drivers", "Windows/w1"}, drive.Listed(form).Skip(9).OrderBy(Function(p) p, StringComparer.Ordinal))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ScansGoOnPastFoldersTheyCannotRead()
+        ' General folders: a second-level folder that denies listing costs only the rest of its parent.
+        Ui.Run(
+            Sub(ui)
+                Dim form = ui.Start()
+                Dim drive As New Drive("a/empty", "b/empty", "c/empty")
+                Dim first = Path.GetFileName(Directory.GetDirectories(drive.Root)(0))
+                drive.Deny(first & "/locked")
+                drive.Scan(form, form.RadioButton3)
+                Assert.Equal({"a", "b", "c"}.Where(Function(n) n <> first).Select(Function(n) n & "/empty"),
+                             drive.Listed(form).Where(Function(p) Not p.StartsWith(first & "/")).OrderBy(Function(p) p))
+            End Sub)
+        ' Program folders: a root that the drive lacks leaves the later roots searched.
+        Ui.Run(
+            Sub(ui)
+                Dim form = ui.Start()
+                Dim drive As New Drive("Program Files/app/bin", "Program Files (x86)/old")
+                drive.Scan(form, form.RadioButton4)
+                Assert.Equal({"Program Files (x86)/old", "Program Files/app/bin"}, drive.Listed(form).OrderBy(Function(p) p, StringComparer.Ordinal))
+            End Sub)
+        ' All areas: a folder under Windows that denies listing, and the scan still ends as usual.
+        Ui.Run(
+            Sub(ui)
+                Dim form = ui.Start()
+                Dim drive As New Drive("b", "Windows/w1")
+                drive.Deny("Windows/app/locked")
+                drive.Scan(form, form.RadioButton6)
+                Assert.Equal({"b", "Windows/w1"}, drive.Listed(form))
+                Assert.Equal(Color.Red, Drive.Rows(form)(1).Cells(0).Style.BackColor)
+                Assert.Equal("2", form.Label3.Text)
+                Assert.True(form.DataGridView1.Visible)
+            End Sub)
     End Sub
 
     <Fact>

@@ -13,8 +13,10 @@ mono "$root/stubs/UpdateServer/bin/Debug/net48/UpdateServer.exe" "$work/updates"
 server=$!
 trap 'kill $server; rm -rf "$work"' EXIT
 cd "$work/run"
+# Root may read any folder; the tests run without that right, as a user does, so a folder can deny listing.
+user=(); if [ "$(id -u)" = 0 ]; then user=(setpriv --bounding-set -dac_override,-dac_read_search); fi
 HOME="$work/home" TESTS_WORK="$work" http_proxy=http://127.0.0.1:8932 MONO_IOMAP=all \
-  mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
+  "${user[@]}" mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
   "$root/tests/bin/Debug/net48/WindowsApplication4.Tests.exe" -parallel none -noshadow -xml "$work/results.xml" "$@" \
   && status=0 || status=$?
 # The plain closing line: N passed, N failed.
