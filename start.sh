@@ -1,13 +1,12 @@
 #!/usr/bin/env bash
 # Starts the program as a user starts it, with the stand-ins that the README names: the update
 # server on 127.0.0.1:8931 reached through http_proxy, explorer.exe on the PATH, MONO_IOMAP=all for
-# the backslash paths, and the folders that Windows always has: C:\Temp and C:\Windows as the
-# relative folders C:/Temp and C:/Windows of the working folder run/, Documents and Downloads in
-# the profile. Needs a display (under Xvfb: DISPLAY=:99 bash start.sh).
+# the backslash paths, the working folder run/, and the folders that Windows always has: Documents
+# and Downloads in the profile. Needs a display (under Xvfb: DISPLAY=:99 bash start.sh).
 set -euo pipefail
 cd "$(dirname "$0")"
 for p in src stubs/UpdateServer stubs/DEFup stubs/explorer; do dotnet build "$p" -nologo -v q "-clp:ErrorsOnly;NoSummary"; done
-mkdir -p run/updates "run/C:/Temp" "run/C:/Windows" "$HOME/Documents" "$HOME/Downloads"
+mkdir -p run/updates "$HOME/Documents" "$HOME/Downloads"
 cp stubs/updates/VersDEF.txt stubs/DEFup/bin/Debug/net48/DEFup.exe run/updates/
 mono stubs/UpdateServer/bin/Debug/net48/UpdateServer.exe run/updates 8931 &
 server=$!

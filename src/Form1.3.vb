@@ -349,8 +349,13 @@ Partial Public Class Form1
     Private Sub AggiornamentiToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles AggiornamentiToolStripMenuItem.Click
         Dim webCli As New System.Net.WebClient
         Dim vers_NEW As String
-        webCli.DownloadFile("http://updates.example/app/VersDEF.txt", "C:\Temp\VersDEF.txt")
-        Using read As TextReader = File.OpenText("C:\Temp\VersDEF.txt")
+        Try
+            webCli.DownloadFile("http://updates.example/app/VersDEF.txt", Path.GetTempPath() & "VersDEF.txt")
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
+        Using read As TextReader = File.OpenText(Path.GetTempPath() & "VersDEF.txt")
             vers_NEW = read.ReadLine
         End Using
         If vers_NEW = VersInst Then

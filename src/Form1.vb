@@ -134,9 +134,14 @@ Partial Public Class Form1
         DataGridView1.Visible = False
         Dim versDown As String
         Dim newWebFile As New WebClient
-        newWebFile.DownloadFile("http://updates.example/app/VersDEF.txt", "C:\Temp\VersDEF.txt")
+        ' Offline, or with the update server down, the window starts without the update check.
+        Try
+            newWebFile.DownloadFile("http://updates.example/app/VersDEF.txt", Path.GetTempPath() & "VersDEF.txt")
+        Catch ex As Exception
+            Exit Sub
+        End Try
         'Verifica update
-        Using sr As TextReader = File.OpenText("C:\Temp\VersDEF.txt")
+        Using sr As TextReader = File.OpenText(Path.GetTempPath() & "VersDEF.txt")
             versDown = sr.ReadLine()
         End Using
         If versDown <> VersInst Then

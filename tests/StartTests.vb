@@ -8,7 +8,7 @@ Public Class StartTests
                 Assert.Equal("Cerca cartelle vuote", form.Button4.Text)
                 Assert.Contains("/", form.CheckedListBox1.Items.Cast(Of String))
                 Assert.True(form.CheckedListBox1.GetItemChecked(0))
-                Assert.Equal(VersInst, File.ReadAllLines("C:/Temp/VersDEF.txt")(0))
+                Assert.Equal(VersInst, File.ReadAllLines(Path.GetTempPath() & "VersDEF.txt")(0))
                 Assert.Empty(ui.Seen)
             End Sub)
     End Sub
@@ -28,5 +28,23 @@ Public Class StartTests
             File.WriteAllText(served, VersInst & vbLf)
         End Try
         MenuTests.InstallerRan()
+    End Sub
+
+    <Fact>
+    Public Sub AnUpdateCheckThatFailsLeavesTheProgramRunning()
+        Dim served = Path.Combine(Ui.Work, "updates", "VersDEF.txt")
+        File.Move(served, served & ".off")
+        Try
+            Ui.Run(
+                Sub(ui)
+                    Dim form = ui.Start()
+                    Assert.True(form.CheckedListBox1.GetItemChecked(0))
+                    Assert.Empty(ui.Seen)
+                    form.AggiornamentiToolStripMenuItem.PerformClick()
+                    Assert.Single(ui.SeenWith("(404) Not Found"))
+                End Sub)
+        Finally
+            File.Move(served & ".off", served)
+        End Try
     End Sub
 End Class

@@ -7,7 +7,7 @@ root=$(cd "$(dirname "$0")/.." && pwd)
 if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a bash "$0" "$@"; fi
 for p in tests stubs/UpdateServer stubs/DEFup; do dotnet build "$root/$p" -nologo -v q "-clp:ErrorsOnly;NoSummary"; done
 work=$(mktemp -d)
-mkdir -p "$work/home/Documents" "$work/home/Downloads" "$work/run/C:/Temp" "$work/updates"
+mkdir -p "$work/home/Documents" "$work/home/Downloads" "$work/run" "$work/updates"
 cp "$root/stubs/updates/VersDEF.txt" "$root/stubs/DEFup/bin/Debug/net48/DEFup.exe" "$work/updates/"
 mono "$root/stubs/UpdateServer/bin/Debug/net48/UpdateServer.exe" "$work/updates" 8932 > "$work/server.log" &
 server=$!
