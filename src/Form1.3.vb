@@ -462,9 +462,7 @@ Partial Public Class Form1
 
         MsgBox("La lista delle cartelle vuote è stata salvata in Documenti")
 
-        For Each p As Process In Process.GetProcessesByName("EXCEL")
-            p.Kill()
-        Next
+        excel.Quit()
     End Sub 'SAVE LIST OF DIRECTORY
 
 End Class

@@ -24,11 +24,7 @@ Partial Public Class Form1
         excel.DisplayAlerts = True
         Me.Cursor = Cursors.Arrow
         MsgBox("Una lista delle cartelle eliminate è stata salvata in Documenti")
-        Dim p As Process()
-        p = System.Diagnostics.Process.GetProcessesByName("EXCEL")
-        For Each pr In p
-            pr.Kill()
-        Next
+        excel.Quit()
     End Sub
 
     Private Sub RestoreCartelleEliminateToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles RestoreCartelleEliminateToolStripMenuItem.Click
@@ -73,11 +69,7 @@ Partial Public Class Form1
             End Select
 
             wb.Close()
-            Dim p As Process()
-            p = System.Diagnostics.Process.GetProcessesByName("EXCEL")
-            For Each pr In p
-                pr.Kill()
-            Next
+            excel.Quit()
             My.Computer.FileSystem.DeleteFile(DirPath & "\Documents\CartEliminate.xlsx")
             ' The list was restored: this session has still removed nothing.
             lineeTB = 0
@@ -114,11 +106,7 @@ Partial Public Class Form1
                 MsgBox("Folders has been restored")
         End Select
         wb.Close()
-        Dim q As Process()
-        q = System.Diagnostics.Process.GetProcessesByName("EXCEL")
-        For Each pr In q
-            pr.Kill()
-        Next
+        excel.Quit()
         My.Computer.FileSystem.DeleteFile(DirPath & "\Documents\CartEliminate.xlsx")
         Me.Cursor = Cursors.Arrow
     End Sub

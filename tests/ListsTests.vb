@@ -7,6 +7,17 @@ Public Class ListsTests
         Return Function(r, c) CStr(book.Worksheets(1).Cells(r, c).Value)
     End Function
 
+    ' Does what the menu does while the user has another spreadsheet open, which must stay open.
+    Private Shared Sub WithAnotherSpreadsheetOpen(menu As Action)
+        Dim program = Path.Combine(Ui.Work, "EXCEL")
+        File.Copy("/bin/sleep", program, True)
+        Using other = Process.Start(program, "60")
+            menu()
+            Assert.False(other.WaitForExit(1000), "another spreadsheet was closed")
+            other.Kill()
+        End Using
+    End Sub
+
     ' Scans a new tree, deletes the selected folders and returns their paths.
     Private Shared Function Removed(ui As Ui, form As Form1, ParamArray tree As String()) As String()
         Dim drive As New Drive(tree)
@@ -27,7 +38,7 @@ Public Class ListsTests
                 Dim form = ui.Start()
                 Dim drive As New Drive("a", "b", "c/d")
                 drive.Scan(form, form.RadioButton3)
-                form.SalvaListaToolStripMenuItem.PerformClick()
+                WithAnotherSpreadsheetOpen(AddressOf form.SalvaListaToolStripMenuItem.PerformClick)
                 Assert.Single(ui.SeenWith("La lista delle cartelle vuote è stata salvata in Documenti"))
                 Dim cell = Sheet("CartVuote.xlsx")
                 Assert.Equal("Pos", cell(1, 1))
@@ -46,7 +57,7 @@ Public Class ListsTests
             Sub(ui)
                 Dim form = ui.Start()
                 Dim paths = Removed(ui, form, "a", "b", "c")
-                form.ListaCartelleEliminate.PerformClick()
+                WithAnotherSpreadsheetOpen(AddressOf form.ListaCartelleEliminate.PerformClick)
                 Assert.Single(ui.SeenWith("Una lista delle cartelle eliminate è stata salvata in Documenti"))
                 Dim cell = Sheet("CartEliminate.xlsx")
                 Assert.Equal("2", cell(1, 3))
@@ -62,7 +73,7 @@ Public Class ListsTests
                 Dim form = ui.Start()
                 Dim paths = Removed(ui, form, "a", "b", "c")
                 Assert.All(paths, Sub(p) Assert.False(Directory.Exists(p)))
-                form.RestoreCartelleEliminateToolStripMenuItem.PerformClick()
+                WithAnotherSpreadsheetOpen(AddressOf form.RestoreCartelleEliminateToolStripMenuItem.PerformClick)
                 Assert.All(paths, Sub(p) Assert.True(Directory.Exists(p)))
                 Assert.Single(ui.SeenWith("Le cartelle sono state ripristinate"))
                 Assert.False(File.Exists(Path.Combine(Documents, "CartEliminate.xlsx")))
@@ -82,7 +93,7 @@ Public Class ListsTests
             Sub(ui)
                 Dim form = ui.Start()
                 ui.Answers.Enqueue(DialogResult.Yes)
-                form.RestoreCartelleEliminateToolStripMenuItem.PerformClick()
+                WithAnotherSpreadsheetOpen(AddressOf form.RestoreCartelleEliminateToolStripMenuItem.PerformClick)
                 Assert.All(paths, Sub(p) Assert.True(Directory.Exists(p)))
                 Assert.Single(ui.SeenWith("Le cartelle sono state ripristinate"))
                 Assert.False(File.Exists(Path.Combine(Documents, "CartEliminate.xlsx")))

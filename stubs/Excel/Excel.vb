@@ -12,6 +12,10 @@ Imports System.Runtime.InteropServices
 Public Class Application
     Public Property DisplayAlerts As Boolean = True
     Public ReadOnly Property Workbooks As New Workbooks
+
+    ' Ends this instance. Its workbooks live only in memory here, so nothing is left to close.
+    Public Sub Quit()
+    End Sub
 End Class
 
 Public Class Workbooks
