@@ -29,12 +29,16 @@ Partial Public Class Form1
                                                                                FileIO.RecycleOption.SendToRecycleBin)
                                     Catch ex As Exception
                                         MsgBox("Non Cancellabile. Ok per continuare")
+                                        ndeleted = ndeleted - 1
+                                        Continue Do
                                     End Try
                                     TextBox2.AppendText(DataGridView1.Rows(nrigs).Cells(2).Value.ToString & vbCrLf)
                                     DataGridView1.Rows.Remove(DataGridView1.Rows(nrigs))
 
                                 End If
                             Loop
+                        Case Else
+                            ndeleted = 0
                     End Select
                 Else
                     MessageBox.Show("non hai selezionato alcuna riga!", "SELEZIONE RIGHE", _
@@ -59,12 +63,16 @@ Partial Public Class Form1
                                                                                FileIO.RecycleOption.SendToRecycleBin)
                                     Catch ex As Exception
                                         MsgBox("Can not be eliminated. Ok to continue.")
+                                        ndeleted = ndeleted - 1
+                                        Continue Do
                                     End Try
                                     TextBox2.AppendText(DataGridView1.Rows(nrigs).Cells(2).Value.ToString & vbCrLf)
                                     DataGridView1.Rows.Remove(DataGridView1.Rows(nrigs))
 
                                 End If
                             Loop
+                        Case Else
+                            ndeleted = 0
                     End Select
                 Else
                     MessageBox.Show("No items selected!", "SELECT ITEMS", _
@@ -120,6 +128,7 @@ Partial Public Class Form1
                                                                        FileIO.RecycleOption.SendToRecycleBin)
                             Catch ex As Exception
                                 MsgBox("Non cancellabile. Ok per continuare")
+                                Continue Do
                             End Try
 
                             TextBox2.AppendText(DataGridView1.Rows(nrigs).Cells(2).Value.ToString & vbCrLf)
@@ -155,6 +164,7 @@ Partial Public Class Form1
                                                                        FileIO.RecycleOption.SendToRecycleBin)
                             Catch ex As Exception
                                 MsgBox("Can not be eliminated. Ok to continu")
+                                Continue Do
                             End Try
 
                             TextBox2.AppendText(DataGridView1.Rows(nrigs).Cells(2).Value.ToString & vbCrLf)
@@ -206,7 +216,7 @@ Partial Public Class Form1
                                                                        FileIO.RecycleOption.SendToRecycleBin)
                             Catch ex As Exception
                                 MsgBox("Non cancellabile. Ok per continuare")
-
+                                Continue Do
                             End Try
 
                             TextBox2.AppendText(DataGridView1.Rows(nrigs).Cells(2).Value.ToString & vbCrLf)
@@ -243,6 +253,7 @@ Partial Public Class Form1
                                                                        FileIO.RecycleOption.SendToRecycleBin)
                             Catch ex As Exception
                                 MsgBox("Can not be eliminated. Ok to continu")
+                                Continue Do
                             End Try
 
                             TextBox2.AppendText(DataGridView1.Rows(nrigs).Cells(2).Value.ToString & vbCrLf)
@@ -292,6 +303,7 @@ Partial Public Class Form1
 
                             Catch ex As Exception
                                 MsgBox("Cartella non rimovibile. Ok per continuare")
+                                Continue Do
                             End Try
 
                             TextBox2.AppendText(DataGridView1.Rows(nrigs).Cells(2).Value.ToString & vbCrLf)
@@ -303,7 +315,7 @@ Partial Public Class Form1
                         Label3.Text = String.Format("{0:N0}", md - 1)
 
                         Label7.Text = String.Format("{0:N0}", ndeleted)
-                        MessageBox.Show("Sono state eliminate tutte le cartelle vuote nei driver selezionati", "ELIMINAZIONE CARTELLE", _
+                        If md = 1 Then MessageBox.Show("Sono state eliminate tutte le cartelle vuote nei driver selezionati", "ELIMINAZIONE CARTELLE", _
                                             MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     End If
                 Catch ex As Exception
@@ -325,6 +337,7 @@ Partial Public Class Form1
                                                                    FileIO.RecycleOption.SendToRecycleBin)
                         Catch ex As Exception
                             MsgBox("Can not be eliminated. Ok to continu")
+                            Continue Do
                         End Try
 
                         TextBox2.AppendText(DataGridView1.Rows(nrigs).Cells(2).Value.ToString & vbCrLf)
@@ -336,7 +349,7 @@ Partial Public Class Form1
                     Label3.Text = String.Format("{0:N0}", md - 1)
 
                     Label7.Text = String.Format("{0:N0}", ndeleted)
-                    MessageBox.Show("All empty folders on the selected driver has been eliminated", _
+                    If md = 1 Then MessageBox.Show("All empty folders on the selected driver has been eliminated", _
                                     "DELETE FOLDERS", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
         End Select

@@ -44,14 +44,14 @@ Public Class DeleteTests
                 s.Form.Button5.PerformClick()
                 Assert.Single(ui.SeenWith("non hai selezionato alcuna riga!"))
                 Assert.Equal(2, Drive.Rows(s.Form).Count)
-                ' A folder that went away after the scan cannot be deleted: the user is told, and
-                ' the row still leaves the list.
-                Directory.Delete(s.Drive.Root & "a")
+                ' A folder that the user may not delete, in a read-only folder: the user is told,
+                ' and the row stays in the list.
+                Process.Start("chmod", "555 """ & s.Drive.Root & """").WaitForExit()
                 SelectRows(s.Form, s.Drive, "a")
                 ui.Answers.Enqueue(DialogResult.Yes)
                 s.Form.Button5.PerformClick()
                 Assert.Single(ui.SeenWith("Non Cancellabile. Ok per continuare"))
-                Assert.Equal({"b"}, s.Drive.Listed(s.Form))
+                Assert.Equal({"a", "b"}, s.Drive.Listed(s.Form).OrderBy(Function(p) p))
             End Sub)
     End Sub
 
