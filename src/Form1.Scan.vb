@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Text
 
 
 Partial Public Class Form1
@@ -13,7 +12,6 @@ Partial Public Class Form1
     ''' time. Finally it colours the number cells of each group. Reparse points are never followed.
     ''' </summary>
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
-        Dim sb As New StringBuilder
         ' arr(10) holds eleven counters, all starting at zero. arr(0) counts the green rows, and
         ' arr(1) to arr(5) count the empty folders of each program-folder root. In the all-areas
         ' mode, arr(6) counts the red rows. The Windows-only mode uses arr(1), and slots 7 to 10

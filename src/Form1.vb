@@ -97,7 +97,6 @@ Partial Public Class Form1
     Private Sub FormExplorer_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' Cerca tutti i drivers esistenti/units se pronti e li aggiunge al CheckedListBox
         Dim DriveIndex As Integer = 0
-        Dim TotalDrives As Integer = My.Computer.FileSystem.Drives.Count
         TextBox1.Visible = False
         ProgressBar1.Visible = False
         RadioButton3.Checked = True
