@@ -94,7 +94,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub FormExplorer_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub Form1_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' Cerca tutti i drivers esistenti/units se pronti e li aggiunge al CheckedListBox
         Dim DriveIndex As Integer = 0
         TextBox1.Visible = False
