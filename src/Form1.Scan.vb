@@ -1026,7 +1026,6 @@ Partial Public Class Form1
             ' total now includes the red rows and equals the number of rows this scan added.
             total = total + arr(k)
             Label3.Text = String.Format("{0:N0}", total)
-            Label3.Text = String.Format("{0:N0}", total)
             ' The results replace the status display: PictureBox1 and TextBox1 hide, and the grid
             ' shows.
             PictureBox1.Visible = False
