@@ -80,13 +80,7 @@ Partial Public Class Form1
             ' is set first so its new text is already in place while the dialog is open. The scan
             ' runs on the UI thread, and the handler does not return until every pass is done.
             Pausa.ShowDialog()
-            ' WaitCursor applies while the pointer is over this form. It stays until the form's
-            ' cursor is set back after the count.
             Cursor = Cursors.WaitCursor
-            ' Cursor.Position is shared, so setting it through the form's Cursor property moves
-            ' the screen pointer itself. intX / 2 is floating division, and the Double is rounded
-            ' to Integer with halves going to even. With intX at 1365, 682.5 - 100 gives 582.5,
-            ' which becomes 582.
             Cursor.Position = New Point(intX / 2 - 100, intY / 2)
             ' Counting pass. It only feeds nrDir, for Label1 and the progress bar maximum, and
             ' adds no rows.
@@ -288,8 +282,6 @@ Partial Public Class Form1
             Catch ex As Exception
             End Try
             Cursor = Cursors.Default
-            ' N0 gives group separators for the current culture and no decimals. 1234567 shows as
-            ' "1,234,567" under en-US and as "1.234.567" under it-IT.
             Label1.Text = String.Format("{0:N0}", nrDir)
             i = 0
             ProgressBar1.Visible = True
@@ -1031,22 +1023,14 @@ Partial Public Class Form1
             PictureBox1.Visible = False
             TextBox1.Visible = False
             DataGridView1.Visible = True
-            ' The cells hold DateTime values, so this format shows day, month and year and drops
-            ' the time of day. Setting the format after the rows were added still applies to them,
-            ' because the style is read when cells are drawn.
             DataGridView1.Columns(3).DefaultCellStyle.Format = "dd-MM-yyyy"
             DataGridView1.Columns(4).DefaultCellStyle.Format = "dd-MM-yyyy"
             DataGridView1.Columns(3).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             DataGridView1.Columns(4).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
             DataGridView1.Columns(0).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
-            ' Header colours from ColumnHeadersDefaultCellStyle show only when the grid's
-            ' EnableHeadersVisualStyles is False. Otherwise the system visual style draws the
-            ' headers.
             With Me.DataGridView1.ColumnHeadersDefaultCellStyle
                 .BackColor = Color.Navy
                 .ForeColor = Color.White
-                ' A bold font derived from the grid's own font, so the headers keep its family and
-                ' size.
                 .Font = New Font(Me.DataGridView1.Font, FontStyle.Bold)
                 .Alignment = DataGridViewContentAlignment.MiddleCenter
             End With
@@ -1063,8 +1047,6 @@ Partial Public Class Form1
                     Me.TextBox1.Text = "Data collection driver " & x
             End Select
             Pausa.ShowDialog()
-            ' The pointer is moved before the wait cursor is set. The order does not matter,
-            ' because each assignment touches a different property.
             Cursor.Position = New Point(intX / 2 - 100, intY / 2)
             Cursor = Cursors.WaitCursor
             Dim SweeperScanner As New DirectoryInfo(x)
